@@ -464,7 +464,7 @@ Public Partial Class Form1
         End If
 
         '日付比較初期化
-        DateStart = Now
+        DateStart = DateAndTime.Now
         DateEnd = DateStart
         '日付比較初期化おわり
 
