@@ -5,7 +5,9 @@
 #   bash scripts/pop3-server.sh stop       stop it
 # User and password: POP3_USER (default test) and POP3_PASS (default secret).
 set -eu
-pkill -f sitei-dovecot.conf 2>/dev/null && sleep 1 || true
+up() { (exec 3<>/dev/tcp/127.0.0.1/110) 2>/dev/null; }
+pkill -f sitei-dovecot.conf 2>/dev/null || true
+for i in $(seq 50); do up || break; sleep 0.2; done
 [ "${1:-}" = stop ] && exit 0
 DIR=$(mkdir -p "${1:-/tmp/sitei-pop3}" && cd "${1:-/tmp/sitei-pop3}" && pwd)
 USER_NAME=${POP3_USER:-test}
@@ -30,9 +32,9 @@ userdb {
 }
 mail_location = maildir:$DIR/mail/%u
 CONF
-dovecot -c "$DIR/sitei-dovecot.conf"
+dovecot -c "$DIR/sitei-dovecot.conf" </dev/null >/dev/null 2>&1
 for i in $(seq 50); do
-  (exec 3<>/dev/tcp/127.0.0.1/110) 2>/dev/null && { echo "$DIR/mail/$USER_NAME/new"; exit 0; }
+  up && { echo "$DIR/mail/$USER_NAME/new"; exit 0; }
   sleep 0.2
 done
 echo "Dovecot did not start; see $DIR/dovecot.log" >&2
