@@ -32,6 +32,6 @@ Public Class FilterForm
         ADSM = TextBox1.Text
         DateStart = CDate(CStr(ParseJapaneseDate(Label1.Text)) & " 0:0:0")
         DateEnd = CDate(CStr(ParseJapaneseDate(Label2.Text)) & " 23:59:59")
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class

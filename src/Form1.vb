@@ -899,6 +899,7 @@ Public Partial Class Form1
 
                 MailList = New ArrayList
                 NewView()
+                SvCnt = 0 : ErCnt = 0
                 Poc.Mde = 2
                 Call StartMail()
 

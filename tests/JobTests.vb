@@ -113,8 +113,12 @@ Public Class JobTests
                          AnswerInput("サンプリング読込", "2")
                          RunJob(F, F.サンプリング読込ToolStripMenuItem)
                          Assert.Equal({"1", "3"}, F.ListView1.Items.Cast(Of ListViewItem).Select(Function(I) I.Text))
+                         AnswerInput("サンプリング読込", "2")
+                         RunJob(F, F.サンプリング読込ToolStripMenuItem)
+                         Assert.Equal("2件のメッセージを保存しました。", Status(F))
                      End Sub)
-        Assert.Equal({"一番目のお知らせ.eml", "三番目のお知らせ.eml"}, Directory.GetFiles(Dir).Select(Function(P) Path.GetFileName(P)).OrderBy(Function(N) N))
+        Assert.Equal({"一番目のお知らせ(1).eml", "一番目のお知らせ.eml", "三番目のお知らせ(1).eml", "三番目のお知らせ.eml"},
+                     Directory.GetFiles(Dir).Select(Function(P) Path.GetFileName(P)).OrderBy(Function(N) N, StringComparer.Ordinal))
     End Sub
 
     <Fact>
@@ -181,6 +185,9 @@ Public Class JobTests
                                                  End Sub)
                          F.フィルタリングToolStripMenuItem.PerformClick()
                          Assert.Equal({"3"}, F.ListView1.Items.Cast(Of ListViewItem).Select(Function(I) I.Text))
+                         ' The main window takes input again once the dialog has gone (Mono's own window state).
+                         Dim Hw As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd")
+                         Assert.True(Hw.GetProperty("Enabled").GetValue(Hw.GetMethod("ObjectFromHandle").Invoke(Nothing, {F.Handle})))
                      End Sub)
     End Sub
 
