@@ -39,7 +39,7 @@ Public Class Pop3Server
             Next
         Next
         For I As Integer = 0 To Msgs.Length - 1
-            File.WriteAllText(Path.Combine(Maildir, (1000 + I).ToString & ".sitei"), Msgs(I))
+            File.WriteAllText(Path.Combine(Maildir, Date.Now.Ticks & "." & (1000 + I) & ".sitei"), Msgs(I))
         Next
     End Sub
 
