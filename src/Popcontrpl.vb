@@ -59,7 +59,7 @@ Public Class Popcontrpl
             Wtr.NewLine = vbCrLf
             Wtr.AutoFlush = True
 
-            Answer(Rdr.ReadLine)
+            Answer(ReadLn)
             RaiseEvent PopMsg("ログイン中")
             Command("USER " & UserName)
             Command("PASS " & PassWard)
@@ -144,24 +144,28 @@ Public Class Popcontrpl
     ''' <summary>Sends one command and returns the +OK line; -ERR ends the run with the server's text.</summary>
     Private Function Command(ByVal Cmd As String) As String
         Wtr.WriteLine(Cmd)
-        Return Answer(Rdr.ReadLine)
+        Return Answer(ReadLn)
     End Function
 
     Private Function Answer(ByVal Res As String) As String
-        If Res Is Nothing Then Throw New IOException("サーバーとの接続が切れました")
         If Not Res.StartsWith("+OK") Then Throw New IOException(Res)
         Return Res
+    End Function
+
+    ''' <summary>One line from the server; a closed connection ends the run.</summary>
+    Private Function ReadLn() As String
+        ReadLn = Rdr.ReadLine
+        If ReadLn Is Nothing Then Throw New IOException("サーバーとの接続が切れました")
     End Function
 
     ''' <summary>A multi-line answer up to the line ".", with dot-stuffed lines restored.</summary>
     Private Function ReadLines() As String
         Dim Sb As New StringBuilder
-        Dim Ln As String = Rdr.ReadLine
+        Dim Ln As String = ReadLn()
         Do Until Ln = "."
-            If Ln Is Nothing Then Throw New IOException("サーバーとの接続が切れました")
             If Ln.StartsWith("..") Then Ln = Ln.Substring(1)
             Sb.Append(Ln).Append(vbCrLf)
-            Ln = Rdr.ReadLine
+            Ln = ReadLn()
         Loop
         Return Sb.ToString
     End Function
