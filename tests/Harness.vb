@@ -157,6 +157,11 @@ Public Module Ui
             Function(It) String.Join("|", It.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(S) S.Text))).ToArray
     End Function
 
+    ''' <summary>The list's Mail No. column, top to bottom.</summary>
+    Public Function Numbers(ByVal F As Form1) As String()
+        Return F.ListView1.Items.Cast(Of ListViewItem).Select(Function(I) I.Text).ToArray
+    End Function
+
     Public Function Status(ByVal F As Form1) As String
         Return F.ToolStripStatusLabel1.Text
     End Function

@@ -76,10 +76,10 @@ Public Class JobTests
     Public Sub J4_J5_OldestFirstAndRange()
         Run(Account, Sub(F)
                          RunJob(F, F.古い方からToolStripMenuItem)
-                         Assert.Equal({"3", "2", "1"}, F.ListView1.Items.Cast(Of ListViewItem).Select(Function(I) I.Text))
+                         Assert.Equal({"3", "2", "1"}, Numbers(F))
                          AnswerInput("範囲指定読込", "2", "3")
                          RunJob(F, F.範囲を指定して読込ToolStripMenuItem)
-                         Assert.Equal({"3", "2"}, F.ListView1.Items.Cast(Of ListViewItem).Select(Function(I) I.Text))
+                         Assert.Equal({"3", "2"}, Numbers(F))
                      End Sub)
     End Sub
 
@@ -112,7 +112,7 @@ Public Class JobTests
                          DropFolder(F, Dir)
                          AnswerInput("サンプリング読込", "2")
                          RunJob(F, F.サンプリング読込ToolStripMenuItem)
-                         Assert.Equal({"1", "3"}, F.ListView1.Items.Cast(Of ListViewItem).Select(Function(I) I.Text))
+                         Assert.Equal({"1", "3"}, Numbers(F))
                          AnswerInput("サンプリング読込", "2")
                          RunJob(F, F.サンプリング読込ToolStripMenuItem)
                          Assert.Equal("2件のメッセージを保存しました。", Status(F))
@@ -148,7 +148,7 @@ Public Class JobTests
                          AnswerMsgBox(DialogResult.Yes)
                          RunJob(F, F.サーバーから削除ToolStripMenuItem)
                          Assert.Equal("2件のメッセージを削除しました。", Status(F))
-                         Assert.Equal({"--", "--", "1"}, F.ListView1.Items.Cast(Of ListViewItem).Select(Function(I) I.Text))
+                         Assert.Equal({"--", "--", "1"}, Numbers(F))
                          Assert.Equal("削除しました。", F.ListView1.Items(1).SubItems(5).Text)
                          Assert.Equal(Color.Gray, F.ListView1.Items(0).ForeColor)
                      End Sub)
@@ -184,7 +184,7 @@ Public Class JobTests
                                                      Fl.Button1.PerformClick()
                                                  End Sub)
                          F.フィルタリングToolStripMenuItem.PerformClick()
-                         Assert.Equal({"3"}, F.ListView1.Items.Cast(Of ListViewItem).Select(Function(I) I.Text))
+                         Assert.Equal({"3"}, Numbers(F))
                          ' The main window takes input again once the dialog has gone (Mono's own window state).
                          Dim Hw As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd")
                          Assert.True(Hw.GetProperty("Enabled").GetValue(Hw.GetMethod("ObjectFromHandle").Invoke(Nothing, {F.Handle})))
@@ -209,7 +209,7 @@ Public Class JobTests
                          Assert.Equal("suzuki@example.com", Clipboard.GetText)
 
                          Raise(F.ListView1, "OnColumnClick", New ColumnClickEventArgs(3))
-                         Assert.Equal({"2", "1", "3"}, F.ListView1.Items.Cast(Of ListViewItem).Select(Function(I) I.Text))
+                         Assert.Equal({"2", "1", "3"}, Numbers(F))
                      End Sub)
     End Sub
 
