@@ -88,6 +88,7 @@ Public Partial Class Form1
     Private Sub List_Add(ByVal DataS As String)
 
         Dim AH As String() = DataS.Split(vbTab)
+        MailList.Add(DataS)
 
         With ListView1.Items
 
@@ -257,8 +258,10 @@ Public Partial Class Form1
 
     Private Sub Poc_SendMsgCnt(ByVal Data As String) Handles Poc.SendMsgCnt
 
-        ' Count-only mode shows the number and ends without touching the list or MemoryMailCount.
+        ' Count-only mode shows the number, keeps it for the closing status and ends without
+        ' touching the list.
         If Poc.Mde = 50 Then
+            MemoryMailCount = Val(Data)
             MsgBox(Val(Data).ToString & "件のメッセージがあります。")
             Poc.PStop = 1
             Exit Sub
@@ -897,6 +900,8 @@ Public Partial Class Form1
 
             Case Else
 
+                If Directory.Exists(Label1.Text) = False Then Label1_Click(sender, e)
+                If Directory.Exists(Label1.Text) = False Then Exit Sub
                 MailList = New ArrayList
                 NewView()
                 SvCnt = 0 : ErCnt = 0

@@ -26,15 +26,17 @@ Module SubRu
             If Not System.IO.Directory.Exists(SettingsFolder) Then
                 System.IO.Directory.CreateDirectory(SettingsFolder)
             End If
-            Dim FST As New FileStream(FileN, FileMode.Create, FileAccess.Write)
-            Dim BDX As String = Join(Setting, vbCr), BTM() As Byte = Enc.GetBytes(BDX)
-            Dim BRT As Byte() = New Byte(BTM.Length) {}
-            RNG.NextBytes(BRT)
-            For i = 0 To BTM.Length - 1
-                BTM(i) = BTM(i) Xor BRT(i)
-            Next
-            FST.Write(BTM, 0, BTM.Length) : FST.Close()
+            Using FST As New FileStream(FileN, FileMode.Create, FileAccess.Write)
+                Dim BDX As String = Join(Setting, vbCr), BTM() As Byte = Enc.GetBytes(BDX)
+                Dim BRT As Byte() = New Byte(BTM.Length) {}
+                RNG.NextBytes(BRT)
+                For i = 0 To BTM.Length - 1
+                    BTM(i) = BTM(i) Xor BRT(i)
+                Next
+                FST.Write(BTM, 0, BTM.Length)
+            End Using
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "エラー")
         Finally
         End Try
     End Sub
@@ -107,9 +109,9 @@ loopp:
     End Function
     Public Function IsDateInRange(ByVal DateA As Date) As Boolean
         Try
-            Dim DZFS() As String = DateA.ToString.Split(" ")
-            Dim DZXS() As String = DateStart.ToString.Split(" ")
-            Dim DZZS() As String = DateEnd.ToString.Split(" ")
+            Dim DZFS() As String = DateA.ToString("yyyy\/MM\/dd").Split(" ")
+            Dim DZXS() As String = DateStart.ToString("yyyy\/MM\/dd").Split(" ")
+            Dim DZZS() As String = DateEnd.ToString("yyyy\/MM\/dd").Split(" ")
             DZFS = DZFS(0).Split("/") : DZXS = DZXS(0).Split("/") : DZZS = DZZS(0).Split("/")
             Dim FCXD As Long = Val("1" & Mid("0000" & DZFS(0), Len(DZFS(0)) + 1, 4) & Mid("00" & DZFS(1), Len(DZFS(1)) + 1, 2) & Mid("00" & DZFS(2), Len(DZFS(2)) + 1, 2))
             Dim FCXDs As Long = Val("1" & Mid("0000" & DZXS(0), Len(DZXS(0)) + 1, 4) & Mid("00" & DZXS(1), Len(DZXS(1)) + 1, 2) & Mid("00" & DZXS(2), Len(DZXS(2)) + 1, 2))

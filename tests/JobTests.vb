@@ -109,9 +109,18 @@ Public Class JobTests
     Public Sub J7_SamplingSavesAndListsEveryNthMessage()
         Dim Dir As String = Folder()
         Run(Account, Sub(F)
+                         ' With no folder chosen the folder dialog opens, and cancelling it starts no run.
+                         AnswerInput("サンプリング読込", "2")
+                         WhenShown("DialogForm", Sub(D) D.Close())
+                         RunJob(F, F.サンプリング読込ToolStripMenuItem)
+                         Assert.Empty(Numbers(F))
                          DropFolder(F, Dir)
                          AnswerInput("サンプリング読込", "2")
                          RunJob(F, F.サンプリング読込ToolStripMenuItem)
+                         Assert.Equal({"1", "3"}, Numbers(F))
+                         ' The sampled rows are what the filter rebuilds the list from.
+                         WhenShown("FilterForm", Sub(D) CType(D, FilterForm).Button1.PerformClick())
+                         F.フィルタリングToolStripMenuItem.PerformClick()
                          Assert.Equal({"1", "3"}, Numbers(F))
                          AnswerInput("サンプリング読込", "2")
                          RunJob(F, F.サンプリング読込ToolStripMenuItem)
