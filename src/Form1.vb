@@ -451,7 +451,7 @@ Public Partial Class Form1
 
         Call LoadData()
 
-        Text = "メール指定受信 2.0.0"
+        Text = Version
         NewView()
 
         MinimumSize = New Size(500, 300)
@@ -467,7 +467,7 @@ Public Partial Class Form1
         End If
 
         '日付比較初期化
-        DateStart = DateAndTime.Now
+        DateStart = Now
         DateEnd = DateStart
         '日付比較初期化おわり
 

@@ -8,7 +8,6 @@ Module SubRu
     Private Enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("ISO-2022-JP")
     Public AsciiEncoding As System.Text.Encoding = System.Text.Encoding.ASCII
     Public Setting() As String
-    Public Now() As String
     Public Password As String
     Public MailList As ArrayList
     Public AddressFilterEnabled As Boolean
