@@ -55,10 +55,10 @@ Public Partial Class Form1
             .PopStart = True
             .PopServer = StA(1)
             .UserName = StA(2)
-            .PassWard = Password
+            .Password = Password
         End With
 
-        Dim TL As New ThreadStart(AddressOf RedStart)
+        Dim TL As New ThreadStart(AddressOf ReadStart)
         Trd = New Thread(TL)
         ' A background thread does not keep the process alive once the form has closed.
         Trd.IsBackground = True
@@ -66,7 +66,7 @@ Public Partial Class Form1
 
     End Sub
 
-    Public Sub RedStart()
+    Public Sub ReadStart()
         Poc.ReadStart()
     End Sub
 
@@ -110,7 +110,7 @@ Public Partial Class Form1
 
     Private Sub Poc_PopEnd(ByVal Data As String) Handles Poc.PopEnd
         Dim Msg As ChangeText
-        Msg = AddressOf ChangeSattus
+        Msg = AddressOf ChangeStatus
 
         Try
 
@@ -166,14 +166,14 @@ Public Partial Class Form1
     End Sub
 
     Private Sub Poc_PopError(ByVal Data As String) Handles Poc.PopError
-        Dim M1 As New ChangeText(AddressOf ChangeSattus)
+        Dim M1 As New ChangeText(AddressOf ChangeStatus)
         Dim Rst As New MdReset(AddressOf M_Rst)
         Invoke(M1, Data)
         Invoke(Rst)
     End Sub
 
     Private Sub Poc_PopMsg(ByVal Data As String) Handles Poc.PopMsg
-        Dim Msg As New ChangeText(AddressOf ChangeSattus)
+        Dim Msg As New ChangeText(AddressOf ChangeStatus)
         Invoke(Msg, Data)
     End Sub
 
@@ -398,7 +398,7 @@ Public Partial Class Form1
 
     End Sub
 
-    Private Sub ChangeSattus(ByVal Data As String)
+    Private Sub ChangeStatus(ByVal Data As String)
         ToolStripStatusLabel1.Text = Data
     End Sub
 

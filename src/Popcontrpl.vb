@@ -20,7 +20,7 @@ Public Class Popcontrpl
     Public PopStart As Boolean
     Public PopServer As String
     Public UserName As String
-    Public PassWard As String
+    Public Password As String
 
     ''' <summary>
     ''' 0 newest first, 9 oldest first, 3 Ia to Ib, 50 count only: TOP n 0 and SendMsgTop.
@@ -62,7 +62,7 @@ Public Class Popcontrpl
             Answer(ReadLn)
             RaiseEvent PopMsg("ログイン中")
             Command("USER " & UserName)
-            Command("PASS " & PassWard)
+            Command("PASS " & Password)
 
             ' +OK count size
             Dim Cnt As Integer = Val(Command("STAT").Split(" ")(1))
