@@ -17,7 +17,7 @@ Public Partial Class Form1
     Private SvAds As String, DlAds As String
     Private SvCnt As Integer, ErCnt As Integer
 
-    Private WithEvents Poc As New Popcontrpl
+    Private WithEvents Poc As New PopControl
 
     Public Sub ReStart()
 
@@ -184,11 +184,11 @@ Public Partial Class Form1
         Try
 
             Dim Ad As New ChangeText(AddressOf List_Add)
-            Dim Sub1 As String = Trim(MineControl.Subject(Data))
-            Dim Fm1 As String = Trim(MineControl.FromName(Data))
-            Dim Fa1 As String = Trim(MineControl.FromAdd(Data))
-            Dim Dt1 As String = Trim(MineControl.GetDate(Data))
-            Dim Md1 As String = Trim(MineControl.MsgID(Data))
+            Dim Sub1 As String = Trim(MimeControl.Subject(Data))
+            Dim Fm1 As String = Trim(MimeControl.FromName(Data))
+            Dim Fa1 As String = Trim(MimeControl.FromAdd(Data))
+            Dim Dt1 As String = Trim(MimeControl.GetDate(Data))
+            Dim Md1 As String = Trim(MimeControl.MsgID(Data))
 
             ' File name is the subject with invalid file-name characters removed, cut to 10
             ' characters. For example, "Re: Report/Q1 summary" becomes "Re ReportQ".
@@ -288,11 +288,11 @@ Public Partial Class Form1
             Dim Kia As Boolean
             Dim Ad As New ChangeText(AddressOf ListAdd)
             Dim Del As New MdReset(AddressOf DelErr)
-            Dim Sub1 As String = Trim(MineControl.Subject(Data))
-            Dim Fm1 As String = Trim(MineControl.FromName(Data))
-            Dim Fa1 As String = Trim(MineControl.FromAdd(Data))
-            Dim Dt1 As String = Trim(MineControl.GetDate(Data))
-            Dim Md1 As String = Trim(MineControl.MsgID(Data))
+            Dim Sub1 As String = Trim(MimeControl.Subject(Data))
+            Dim Fm1 As String = Trim(MimeControl.FromName(Data))
+            Dim Fa1 As String = Trim(MimeControl.FromAdd(Data))
+            Dim Dt1 As String = Trim(MimeControl.GetDate(Data))
+            Dim Md1 As String = Trim(MimeControl.MsgID(Data))
 
             Dim Hen As String()
 
@@ -367,11 +367,11 @@ Public Partial Class Form1
 
     Private Sub ListAdd(ByVal Data As String)
 
-        Dim S1 As String = Trim(MineControl.Subject(Data))
-        Dim F1 As String = Trim(MineControl.FromName(Data))
-        Dim A1 As String = Trim(MineControl.FromAdd(Data))
-        Dim D1 As String = Trim(MineControl.GetDate(Data))
-        Dim M1 As String = Trim(MineControl.MsgID(Data))
+        Dim S1 As String = Trim(MimeControl.Subject(Data))
+        Dim F1 As String = Trim(MimeControl.FromName(Data))
+        Dim A1 As String = Trim(MimeControl.FromAdd(Data))
+        Dim D1 As String = Trim(MimeControl.GetDate(Data))
+        Dim M1 As String = Trim(MimeControl.MsgID(Data))
 
         With ListView1
 

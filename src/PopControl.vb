@@ -6,7 +6,7 @@ Imports System.Text
 ''' The POP3 worker. ReadStart runs on a background thread and raises every event there; the
 ''' handlers answer in PStop before the event returns.
 ''' </summary>
-Public Class Popcontrpl
+Public Class PopControl
 
     Public Event DeleteMsg(ByVal Data As String)
     Public Event PopEnd(ByVal Data As String)

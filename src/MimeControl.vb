@@ -2,7 +2,7 @@ Imports System.Text
 Imports System.Text.RegularExpressions
 Imports System.Globalization
 
-Module MineControl
+Module MimeControl
 
     ' An encoded word: =?charset?B or Q?text?=
     Private ReadOnly EncWord As New Regex("=\?([^?]+)\?([BbQq])\?([^?]*)\?=")
