@@ -23,11 +23,9 @@ Public Partial Class Form1
 
         ' Setting(0) is tab-separated. Index 0 is the account name, 1 the server, 2 the user, 3
         ' the stored password, and 4 is "1" when the stored password is to be used.
-        Dim StR As String = Setting(0)
-        Dim StA As String() = StR.Split(vbTab)
+        Dim StA As String() = Setting(0).Split(vbTab)
 
-        Dim PNu As String = Replace(StA(1), ".", "")
-        If IsNumeric(PNu) = True OrElse Trim(StA(1)) = "" Then
+        If IsNumeric(Replace(StA(1), ".", "")) = True OrElse Trim(StA(1)) = "" Then
             ToolStripStatusLabel1.Text = "サーバー異常です"
             M_Rst()
             Exit Sub
@@ -58,8 +56,7 @@ Public Partial Class Form1
             .Password = Password
         End With
 
-        Dim TL As New ThreadStart(AddressOf ReadStart)
-        Trd = New Thread(TL)
+        Trd = New Thread(AddressOf ReadStart)
         ' A background thread does not keep the process alive once the form has closed.
         Trd.IsBackground = True
         Trd.Start()
@@ -76,8 +73,7 @@ Public Partial Class Form1
     ''' </summary>
     Private Sub Poc_DeleteMsg(ByVal Data As String) Handles Poc.DeleteMsg
         SvCnt += 1
-        Dim DLV As New MdReset(AddressOf DelView)
-        Invoke(DLV)
+        Invoke(New MdReset(AddressOf DelView))
 
     End Sub
 
@@ -109,8 +105,7 @@ Public Partial Class Form1
     End Sub
 
     Private Sub Poc_PopEnd(ByVal Data As String) Handles Poc.PopEnd
-        Dim Msg As ChangeText
-        Msg = AddressOf ChangeStatus
+        Dim Msg As New ChangeText(AddressOf ChangeStatus)
 
         Try
 
@@ -159,22 +154,18 @@ Public Partial Class Form1
         Finally
             ' Runs even when building the message throws, so the buttons are always put back into
             ' the idle state.
-            Dim Rst As New MdReset(AddressOf M_Rst)
-            Invoke(Rst)
+            Invoke(New MdReset(AddressOf M_Rst))
         End Try
 
     End Sub
 
     Private Sub Poc_PopError(ByVal Data As String) Handles Poc.PopError
-        Dim M1 As New ChangeText(AddressOf ChangeStatus)
-        Dim Rst As New MdReset(AddressOf M_Rst)
-        Invoke(M1, Data)
-        Invoke(Rst)
+        Invoke(New ChangeText(AddressOf ChangeStatus), Data)
+        Invoke(New MdReset(AddressOf M_Rst))
     End Sub
 
     Private Sub Poc_PopMsg(ByVal Data As String) Handles Poc.PopMsg
-        Dim Msg As New ChangeText(AddressOf ChangeStatus)
-        Invoke(Msg, Data)
+        Invoke(New ChangeText(AddressOf ChangeStatus), Data)
     End Sub
 
     Private Sub Poc_SendMsg(ByVal Data As String) Handles Poc.SendMsg
@@ -183,7 +174,6 @@ Public Partial Class Form1
 
         Try
 
-            Dim Ad As New ChangeText(AddressOf List_Add)
             Dim Sub1 As String = Trim(MimeControl.Subject(Data))
             Dim Fm1 As String = Trim(MimeControl.FromName(Data))
             Dim Fa1 As String = Trim(MimeControl.FromAdd(Data))
@@ -210,16 +200,12 @@ Public Partial Class Form1
                 Case 1
                     '指定読込
 
-                    Dim RI As String
-
                     ' A message is saved only when subject, sender name, address, date and ID all
                     ' equal one checked row. The mail number in Hen(0) is not compared. With no
                     ' checked rows, Kia stays False and the message counts as a failure.
                     For I As Integer = 0 To Poc.ReadIndex.Count - 1
 
-                        RI = Poc.ReadIndex(I).ToString
-
-                        Hen = RI.Split(vbTab)
+                        Hen = Poc.ReadIndex(I).ToString.Split(vbTab)
 
                         If Sub1 = Hen(1) AndAlso Fm1 = Hen(2) AndAlso _
                             Fa1 = Hen(3) AndAlso Dt1 = Hen(4) AndAlso Md1 = Hen(5) Then
@@ -241,7 +227,7 @@ Public Partial Class Form1
                 Case 2
                     File.WriteAllText(DH, Data, AsciiEncoding)
                     SvCnt += 1
-                    Invoke(Ad, Poc.MailIndex.ToString & vbTab & Sub1 & vbTab & Fm1 & vbTab & Fa1 & vbTab & Dt1 & vbTab & Md1)
+                    Invoke(New ChangeText(AddressOf List_Add), Poc.MailIndex.ToString & vbTab & Sub1 & vbTab & Fm1 & vbTab & Fa1 & vbTab & Dt1 & vbTab & Md1)
 
 
             End Select
@@ -286,8 +272,6 @@ Public Partial Class Form1
         Try
 
             Dim Kia As Boolean
-            Dim Ad As New ChangeText(AddressOf ListAdd)
-            Dim Del As New MdReset(AddressOf DelErr)
             Dim Sub1 As String = Trim(MimeControl.Subject(Data))
             Dim Fm1 As String = Trim(MimeControl.FromName(Data))
             Dim Fa1 As String = Trim(MimeControl.FromAdd(Data))
@@ -304,9 +288,7 @@ Public Partial Class Form1
 
                     For I As Integer = 0 To Poc.DelIndex.Count - 1
 
-                        Dim RI As String = Poc.DelIndex(I).ToString
-
-                        Hen = RI.Split(vbTab)
+                        Hen = Poc.DelIndex(I).ToString.Split(vbTab)
 
                         If Sub1 = Hen(1) AndAlso Fm1 = Hen(2) AndAlso _
                             Fa1 = Hen(3) AndAlso Dt1 = Hen(4) AndAlso Md1 = Hen(5) Then
@@ -320,7 +302,7 @@ Public Partial Class Form1
                         Poc.PStop = 9
                     Else
                         Poc.PStop = 1
-                        Invoke(Del)
+                        Invoke(New MdReset(AddressOf DelErr))
                         ErCnt += 1
                     End If
 
@@ -334,7 +316,7 @@ Public Partial Class Form1
                     If FilBool(ADN) = True Then
                         ' The raw data is passed on and ListAdd parses it again on the UI thread.
                         ' The row number is read from Poc.MailIndex at that moment.
-                        Invoke(Ad, Data)
+                        Invoke(New ChangeText(AddressOf ListAdd), Data)
                     End If
 
                     Poc.PStop = 1
@@ -926,9 +908,7 @@ Public Partial Class Form1
         Dim AH As String() = DataA.Split(vbTab)
 
         If AddressFilterEnabled = True Then
-            Dim BT1 As String = Trim(ADSM)
-            Dim BT2 As String = Trim(AH(3))
-            If BT1 <> BT2 Then Return False
+            If Trim(ADSM) <> Trim(AH(3)) Then Return False
         End If
 
         If DateFilterEnabled = True Then
@@ -971,8 +951,7 @@ Public Partial Class Form1
         With ListView1
             If .SelectedItems.Count = 0 Then Exit Sub
             ' Column 3 holds the address and is taken from the first selected row only.
-            Dim S As String = .SelectedItems(0).SubItems(3).Text
-            Clipboard.SetText(S)
+            Clipboard.SetText(.SelectedItems(0).SubItems(3).Text)
         End With
     End Sub
 
