@@ -23,13 +23,13 @@ Public Class FilterForm
         Label2.Text = FormatDateLabel(CStr(DateEnd))
         CheckBox1.Checked = AddressFilterEnabled
         CheckBox2.Checked = DateFilterEnabled
-        TextBox1.Text = ADSM
+        TextBox1.Text = FilterAddress
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         AddressFilterEnabled = CheckBox1.Checked
         DateFilterEnabled = CheckBox2.Checked
-        ADSM = TextBox1.Text
+        FilterAddress = TextBox1.Text
         DateStart = CDate(CStr(ParseJapaneseDate(Label1.Text)) & " 0:0:0")
         DateEnd = CDate(CStr(ParseJapaneseDate(Label2.Text)) & " 23:59:59")
         Me.Close()

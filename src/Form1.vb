@@ -169,8 +169,8 @@ Public Partial Class Form1
     End Sub
 
     Private Sub Poc_SendMsg(ByVal Data As String) Handles Poc.SendMsg
-        Dim Kia As Boolean
-        Dim Hen As String()
+        Dim Matched As Boolean
+        Dim Row As String()
 
         Try
 
@@ -182,7 +182,7 @@ Public Partial Class Form1
 
             ' File name is the subject with invalid file-name characters removed, cut to 10
             ' characters. For example, "Re: Report/Q1 summary" becomes "Re ReportQ".
-            Dim DH As String = Dnss(Sub1)
+            Dim DH As String = SafeFileName(Sub1)
             If DH.Length > 10 Then
                 DH = Mid(DH, 1, 10)
             End If
@@ -201,21 +201,21 @@ Public Partial Class Form1
                     '指定読込
 
                     ' A message is saved only when subject, sender name, address, date and ID all
-                    ' equal one checked row. The mail number in Hen(0) is not compared. With no
-                    ' checked rows, Kia stays False and the message counts as a failure.
+                    ' equal one checked row. The mail number in Row(0) is not compared. With no
+                    ' checked rows, Matched stays False and the message counts as a failure.
                     For I As Integer = 0 To Poc.ReadIndex.Count - 1
 
-                        Hen = Poc.ReadIndex(I).ToString.Split(vbTab)
+                        Row = Poc.ReadIndex(I).ToString.Split(vbTab)
 
-                        If Sub1 = Hen(1) AndAlso Fm1 = Hen(2) AndAlso _
-                            Fa1 = Hen(3) AndAlso Dt1 = Hen(4) AndAlso Md1 = Hen(5) Then
-                            Kia = True
+                        If Sub1 = Row(1) AndAlso Fm1 = Row(2) AndAlso _
+                            Fa1 = Row(3) AndAlso Dt1 = Row(4) AndAlso Md1 = Row(5) Then
+                            Matched = True
                             Exit For
                         End If
-                        Kia = False
+                        Matched = False
                     Next
 
-                    If Kia = True Then
+                    If Matched = True Then
                         File.WriteAllText(DH, Data, AsciiEncoding)
                         SvCnt += 1
                     Else
@@ -271,14 +271,14 @@ Public Partial Class Form1
 
         Try
 
-            Dim Kia As Boolean
+            Dim Matched As Boolean
             Dim Sub1 As String = Trim(MimeControl.Subject(Data))
             Dim Fm1 As String = Trim(MimeControl.FromName(Data))
             Dim Fa1 As String = Trim(MimeControl.FromAdd(Data))
             Dim Dt1 As String = Trim(MimeControl.GetDate(Data))
             Dim Md1 As String = Trim(MimeControl.MsgID(Data))
 
-            Dim Hen As String()
+            Dim Row As String()
 
             Select Case Poc.Mde
 
@@ -288,17 +288,17 @@ Public Partial Class Form1
 
                     For I As Integer = 0 To Poc.DelIndex.Count - 1
 
-                        Hen = Poc.DelIndex(I).ToString.Split(vbTab)
+                        Row = Poc.DelIndex(I).ToString.Split(vbTab)
 
-                        If Sub1 = Hen(1) AndAlso Fm1 = Hen(2) AndAlso _
-                            Fa1 = Hen(3) AndAlso Dt1 = Hen(4) AndAlso Md1 = Hen(5) Then
-                            Kia = True
+                        If Sub1 = Row(1) AndAlso Fm1 = Row(2) AndAlso _
+                            Fa1 = Row(3) AndAlso Dt1 = Row(4) AndAlso Md1 = Row(5) Then
+                            Matched = True
                             Exit For
                         End If
-                        Kia = False
+                        Matched = False
                     Next
 
-                    If Kia = True Then
+                    If Matched = True Then
                         Poc.PStop = 9
                     Else
                         Poc.PStop = 1
@@ -376,7 +376,7 @@ Public Partial Class Form1
 
         End With
 
-        ReCom()
+        ResizeColumns()
 
     End Sub
 
@@ -400,7 +400,7 @@ Public Partial Class Form1
         Button1.Text = "メールリスト取得"
         Button1.Enabled = True
         Button2.Enabled = True
-        ReCom()
+        ResizeColumns()
     End Sub
 
     Private Sub M_Set()
@@ -609,7 +609,7 @@ Public Partial Class Form1
                     If .Checked = True Then
 
                         ' Each entry is the row text plus every column joined by tabs, matching
-                        ' the Hen(0) to Hen(5) layout that Poc_SendMsg compares against.
+                        ' the Row(0) to Row(5) layout that Poc_SendMsg compares against.
                         Dim Dta As String = .Text
 
                         For KI As Integer = 1 To ListView1.Columns.Count - 1
@@ -634,7 +634,7 @@ Public Partial Class Form1
 
     End Sub
 
-    Private Sub ReCom()
+    Private Sub ResizeColumns()
         With ListView1
 
             For i As Integer = 0 To .Columns.Count - 1
@@ -671,14 +671,14 @@ Public Partial Class Form1
         End If
     End Sub
 
-    Private Function Dnss(ByVal Dta As String) As String
+    Private Function SafeFileName(ByVal Dta As String) As String
 
-        Dnss = Dta
+        SafeFileName = Dta
 
         Dim Mdc As Char() = Path.GetInvalidFileNameChars
 
         For I As Integer = 0 To Mdc.Length - 1
-            Dnss = Replace(Dnss, Mdc(I).ToString, "")
+            SafeFileName = Replace(SafeFileName, Mdc(I).ToString, "")
         Next
     End Function
 
@@ -908,7 +908,7 @@ Public Partial Class Form1
         Dim AH As String() = DataA.Split(vbTab)
 
         If AddressFilterEnabled = True Then
-            If Trim(ADSM) <> Trim(AH(3)) Then Return False
+            If Trim(FilterAddress) <> Trim(AH(3)) Then Return False
         End If
 
         If DateFilterEnabled = True Then
@@ -943,7 +943,7 @@ Public Partial Class Form1
 
         End With
 
-        Call ReCom()
+        Call ResizeColumns()
 
     End Sub
 

@@ -11,7 +11,7 @@ Module SubRu
     Public Password As String
     Public MailList As ArrayList
     Public AddressFilterEnabled As Boolean
-    Public ADSM As String
+    Public FilterAddress As String
     Public DateFilterEnabled As Boolean
     Public DateStart As Date
     Public DateEnd As Date
