@@ -108,15 +108,15 @@ loopp:
     End Function
     Public Function IsDateInRange(ByVal DateA As Date) As Boolean
         Try
-            Dim DZFS() As String = DateA.ToString("yyyy\/MM\/dd").Split(" ")
-            Dim DZXS() As String = DateStart.ToString("yyyy\/MM\/dd").Split(" ")
-            Dim DZZS() As String = DateEnd.ToString("yyyy\/MM\/dd").Split(" ")
-            DZFS = DZFS(0).Split("/") : DZXS = DZXS(0).Split("/") : DZZS = DZZS(0).Split("/")
-            Dim FCXD As Long = Val("1" & Mid("0000" & DZFS(0), Len(DZFS(0)) + 1, 4) & Mid("00" & DZFS(1), Len(DZFS(1)) + 1, 2) & Mid("00" & DZFS(2), Len(DZFS(2)) + 1, 2))
-            Dim FCXDs As Long = Val("1" & Mid("0000" & DZXS(0), Len(DZXS(0)) + 1, 4) & Mid("00" & DZXS(1), Len(DZXS(1)) + 1, 2) & Mid("00" & DZXS(2), Len(DZXS(2)) + 1, 2))
-            Dim FCdXD As Long = Val("1" & Mid("0000" & DZZS(0), Len(DZZS(0)) + 1, 4) & Mid("00" & DZZS(1), Len(DZZS(1)) + 1, 2) & Mid("00" & DZZS(2), Len(DZZS(2)) + 1, 2))
-            If FCXD < FCXDs Then Return False
-            If FCXD > FCdXD Then Return False
+            Dim DateParts() As String = DateA.ToString("yyyy\/MM\/dd").Split(" ")
+            Dim StartParts() As String = DateStart.ToString("yyyy\/MM\/dd").Split(" ")
+            Dim EndParts() As String = DateEnd.ToString("yyyy\/MM\/dd").Split(" ")
+            DateParts = DateParts(0).Split("/") : StartParts = StartParts(0).Split("/") : EndParts = EndParts(0).Split("/")
+            Dim DateNum As Long = Val("1" & Mid("0000" & DateParts(0), Len(DateParts(0)) + 1, 4) & Mid("00" & DateParts(1), Len(DateParts(1)) + 1, 2) & Mid("00" & DateParts(2), Len(DateParts(2)) + 1, 2))
+            Dim StartNum As Long = Val("1" & Mid("0000" & StartParts(0), Len(StartParts(0)) + 1, 4) & Mid("00" & StartParts(1), Len(StartParts(1)) + 1, 2) & Mid("00" & StartParts(2), Len(StartParts(2)) + 1, 2))
+            Dim EndNum As Long = Val("1" & Mid("0000" & EndParts(0), Len(EndParts(0)) + 1, 4) & Mid("00" & EndParts(1), Len(EndParts(1)) + 1, 2) & Mid("00" & EndParts(2), Len(EndParts(2)) + 1, 2))
+            If DateNum < StartNum Then Return False
+            If DateNum > EndNum Then Return False
             Return True
         Catch ex As Exception
             Return False
