@@ -33,8 +33,8 @@ Public Class Pop3Server
 
     ''' <summary>Empties the mailbox, then puts these messages in, in order.</summary>
     Public Sub Fill(ByVal ParamArray Msgs As String())
-        For Each Sub1 As String In {"new", "cur"}
-            For Each F As String In Directory.GetFiles(Path.Combine(Maildir, "..", Sub1))
+        For Each Folder As String In {"new", "cur"}
+            For Each F As String In Directory.GetFiles(Path.Combine(Maildir, "..", Folder))
                 File.Delete(F)
             Next
         Next
@@ -105,9 +105,9 @@ Public Module Ui
 
     ''' <summary>Handles the form's messages until Cond holds; fails after 20 seconds.</summary>
     Public Sub WaitFor(ByVal Cond As Func(Of Boolean))
-        Dim Until1 As Date = Date.Now.AddSeconds(20)
+        Dim Deadline As Date = Date.Now.AddSeconds(20)
         Do Until Cond()
-            If Date.Now > Until1 Then Throw New TimeoutException("condition not met")
+            If Date.Now > Deadline Then Throw New TimeoutException("condition not met")
             Application.DoEvents()
             Thread.Sleep(10)
         Loop

@@ -1,4 +1,4 @@
-''' <summary>The jobs of JOBS.md, each done through Form1 as a user does it, against Dovecot.</summary>
+''' <summary>The program's jobs, each done through Form1 as a user does it, against Dovecot.</summary>
 <Collection("Pop3")>
 Public Class JobTests
 
@@ -10,7 +10,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J1_StartShowsTitleColumnsAndSavedAccount()
+    Public Sub StartShowsTitleColumnsAndSavedAccount()
         Run(Account, Sub(F)
                          Assert.Equal("メール指定受信 2.0.0", F.Text)
                          Assert.Equal(6, F.ListView1.Columns.Count)
@@ -20,7 +20,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J2_SettingsAreSavedShownAndLoadedAgain()
+    Public Sub SettingsAreSavedShownAndLoadedAgain()
         Run(Nothing, Sub(F)
                          WhenShown("FrSetting", Sub(D)
                                                     Dim S As FrSetting = D
@@ -36,7 +36,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J3_ListAsksThePasswordAndShowsDecodedHeaders()
+    Public Sub ListAsksThePasswordAndShowsDecodedHeaders()
         Run(Account.Replace(vbTab & "1", vbTab), Sub(F)
                                                      WhenShown("passinput", Sub(D)
                                                                                 CType(D, passinput).TextBox1.Text = "secret"
@@ -55,7 +55,7 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub J3_LoginFailuresEndTheRunWithTheirMessage()
+    Public Sub LoginFailuresEndTheRunWithTheirMessage()
         Run(Account.Replace("secret", "wrong"), Sub(F)
                                                     RunJob(F, F.Button1)
                                                     Assert.StartsWith("-ERR", Status(F))
@@ -73,7 +73,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J4_J5_OldestFirstAndRange()
+    Public Sub OldestFirstAndRange()
         Run(Account, Sub(F)
                          RunJob(F, F.古い方からToolStripMenuItem)
                          Assert.Equal({"3", "2", "1"}, Numbers(F))
@@ -84,7 +84,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J6_CountShowsAMessageBox()
+    Public Sub CountShowsAMessageBox()
         Dim Seen As String = Nothing
         Run(Account, Sub(F)
                          AnswerMsgBox(DialogResult.OK, Sub(T) Seen = T)
@@ -106,7 +106,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J7_SamplingSavesAndListsEveryNthMessage()
+    Public Sub SamplingSavesAndListsEveryNthMessage()
         Dim Dir As String = Folder()
         Run(Account, Sub(F)
                          ' With no folder chosen the folder dialog opens, and cancelling it starts no run.
@@ -131,7 +131,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J8_J13_SaveCheckedIntoTheDroppedFolder()
+    Public Sub SaveCheckedIntoTheDroppedFolder()
         Dim Dir As String = Folder()
         Run(Account, Sub(F)
                          RunJob(F, F.Button1)
@@ -149,7 +149,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J9_DeleteCheckedRenumbersAndKeepsChangedRows()
+    Public Sub DeleteCheckedRenumbersAndKeepsChangedRows()
         Run(Account, Sub(F)
                          RunJob(F, F.Button1)
                          F.ListView1.Items(0).Checked = True
@@ -178,7 +178,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J10_FilterByAddressAndPickedDatesWithoutReconnecting()
+    Public Sub FilterByAddressAndPickedDatesWithoutReconnecting()
         Run(Account, Sub(F)
                          RunJob(F, F.Button1)
                          Server.Fill()
@@ -207,7 +207,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J11_J12_CopyAddressAndSortByColumn()
+    Public Sub CopyAddressAndSortByColumn()
         Run(Account, Sub(F)
                          RunJob(F, F.Button1)
                          Clipboard.SetText("before")
@@ -223,7 +223,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J14_StopAndCloseDuringARun()
+    Public Sub StopAndCloseDuringARun()
         Server.Fill(Enumerable.Range(1, 30).Select(Function(N) Pop3Server.Mail(N, "件名" & N, "名前", "a@example.com", "Thu, 10 Dec 2026 12:00:00 +0000")).ToArray)
         Dim Closed As Boolean, During As Action = Nothing
         Run(Account, Sub(F)
